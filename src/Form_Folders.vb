@@ -51,10 +51,11 @@ Public Class Form_Folders
         TextLen = RTB.TextLength
         SPos = 0
         ' If the text is absent, LastIndexOf gives -1 and the loop is skipped. Each Find from SPos
-        ' selects the next occurrence so the font change applies to it.
+        ' gives the next occurrence, and Select marks it (Mono's Find does not) so the font change
+        ' applies to it.
         LPos = RTB.Text.LastIndexOf(TextToFind)
         Do While SPos < LPos            'Til the last occurance in the file
-            RTB.Find(TextToFind, SPos, TextLen, RichTextBoxFinds.None)      'Find the Text in the output
+            RTB.Select(RTB.Find(TextToFind, SPos, TextLen, RichTextBoxFinds.None), TextToFind.Length)      'Find the Text in the output
             RTB.SelectionFont = New Font(RTB.Font, FontStyle.Bold)          'Set the font to BOLD
             ' IndexOf from SPos returns the occurrence Find just selected, and +1 moves past its
             ' first character so the next pass reaches the following one.
@@ -68,7 +69,7 @@ Public Class Form_Folders
         SPos = 0
         LPos = RTB.Text.LastIndexOf(TextToFind)
         Do While SPos < LPos            'Til the last occurance in the file
-            RTB.Find(TextToFind, SPos, TextLen, RichTextBoxFinds.None)      'Find the Text in the output
+            RTB.Select(RTB.Find(TextToFind, SPos, TextLen, RichTextBoxFinds.None), TextToFind.Length)      'Find the Text in the output
             RTB.SelectionFont = New Font(RTB.Font, FontStyle.Bold)          'Set the font to BOLD
             SPos = RTB.Text.IndexOf(TextToFind, SPos) + 1                   'Loop SPOS to the next pos in the output
         Loop
@@ -80,7 +81,7 @@ Public Class Form_Folders
         SPos = 0
         LPos = RTB.Text.LastIndexOf(TextToFind)
         Do While SPos < LPos            'Til the last occurance in the file
-            RTB.Find(TextToFind, SPos, TextLen, RichTextBoxFinds.None)      'Find the Text in the output
+            RTB.Select(RTB.Find(TextToFind, SPos, TextLen, RichTextBoxFinds.None), TextToFind.Length)      'Find the Text in the output
             RTB.SelectionFont = New Font(RTB.Font, FontStyle.Bold)          'Set the font to BOLD
             RTB.SelectionColor = Color.Red
             RTB.SelectionAlignment = HorizontalAlignment.Center
@@ -102,7 +103,7 @@ Public Class Form_Folders
         SPos = 0
         LPos = RTB.Text.LastIndexOf(TextToFind)
         Do While SPos < LPos            'Til the last occurance in the file
-            RTB.Find(TextToFind, SPos, TextLen, RichTextBoxFinds.None)      'Find the Text in the output
+            RTB.Select(RTB.Find(TextToFind, SPos, TextLen, RichTextBoxFinds.None), TextToFind.Length)      'Find the Text in the output
             RTB.SelectionBackColor = Color.Wheat
             SPos = RTB.Text.IndexOf(TextToFind, SPos) + 1                   'Loop SPOS to the next pos in the output
         Loop
@@ -259,7 +260,7 @@ Public Class Form_Folders
             If (((ace.FileSystemRights And FileSystemRights.WriteAttributes) = FileSystemRights.WriteAttributes) And Not inheritsWriteAttributes) Then
                 RichTextBox_Output.Text &= "Write Attributes" + vbTab
             End If
-            If (((ace.FileSystemRights And FileSystemRights.WriteExtendedAttributes) = FileSystemRights.WriteExtendedAttributes) And Not inheritsWriteAttributes) Then
+            If (((ace.FileSystemRights And FileSystemRights.WriteExtendedAttributes) = FileSystemRights.WriteExtendedAttributes) And Not inheritsWriteExtendedAttributes) Then
                 RichTextBox_Output.Text &= "WriteExtended Attributes" + vbTab
             End If
             If (((ace.FileSystemRights And FileSystemRights.DeleteSubdirectoriesAndFiles) = FileSystemRights.DeleteSubdirectoriesAndFiles) And Not inheritsDeleteSubfoldersAndFiles) Then
@@ -632,7 +633,7 @@ Public Class Form_Folders
                 '-------------
                 'Get Filename
                 '-------------
-                For x = 0 To Len(PathOLD) - 1
+                For x = 0 To Len(CForm(i).Text) - 1
                     ' The window title is "ACL -" followed by the path, so "ACL -C:\Data\Reports"
                     ' proposes "Reports".
                     If Mid(CForm(i).Text, Len(CForm(i).Text) - x, 1) = "\" Then
@@ -660,7 +661,7 @@ Public Class Form_Folders
             '-------------------------------
             Dim c As Integer = -1
             Dim x As Integer
-            For x = 1 To CForm.Length - 1
+            For x = 0 To CForm.Length - 1
                 Try
                     If CForm(x).IsDisposed Then
                         c = x
