@@ -200,7 +200,6 @@ Public Class Form_Folders
                 inheritsWriteExtendedAttributes = True
                 inheritsDelete = True
                 inheritsReadPermissions = True
-                inheritsSynchronize = True
             End If
             If (ace.FileSystemRights And FileSystemRights.ReadAndExecute) = FileSystemRights.ReadAndExecute Then
                 RichTextBox_Output.Text &= "Read And Execute" & vbTab
@@ -209,18 +208,12 @@ Public Class Form_Folders
                 inheritsReadAttributes = True
                 inheritsReadExtendedAttributes = True
                 inheritsReadPermissions = True
-                inheritsSynchronize = True
             End If
             ' ListDirectory and ReadData share the same FileSystemRights value, so this test
             ' prints the folder name of the right.
             If (ace.FileSystemRights And FileSystemRights.ReadData) = FileSystemRights.ReadData Then
                 RichTextBox_Output.Text &= "ListDirectory" & vbTab
-                inheritsTraverseFolderOrExecuteFile = True
                 inheritsListFolderOrReadData = True
-                inheritsReadAttributes = True
-                inheritsReadExtendedAttributes = True
-                inheritsReadPermissions = True
-                inheritsSynchronize = True
             End If
             If (ace.FileSystemRights And FileSystemRights.Read) = FileSystemRights.Read Then
                 RichTextBox_Output.Text &= "Read" & vbTab
@@ -228,7 +221,6 @@ Public Class Form_Folders
                 inheritsReadAttributes = True
                 inheritsReadExtendedAttributes = True
                 inheritsReadPermissions = True
-                inheritsSynchronize = True
             End If
             If (ace.FileSystemRights And FileSystemRights.Write) = FileSystemRights.Write Then
                 RichTextBox_Output.Text &= "Write" & vbTab
@@ -236,8 +228,6 @@ Public Class Form_Folders
                 inheritsCreateFoldersOrAppendData = True
                 inheritsWriteAttributes = True
                 inheritsWriteExtendedAttributes = True
-                inheritsReadPermissions = True
-                inheritsSynchronize = True
             End If
             If (((ace.FileSystemRights And FileSystemRights.ExecuteFile) = FileSystemRights.ExecuteFile) And Not inheritsTraverseFolderOrExecuteFile) Then
                 RichTextBox_Output.Text &= "Travers Folder/Execute File" + vbTab
@@ -532,8 +522,7 @@ Public Class Form_Folders
                     Exit For
                 End If
             Next
-            SaveFileDialog1.ShowDialog()
-            If Len(SaveFileDialog1.FileName) > 0 Then
+            If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' SaveFile with only a path writes Rich Text, so the highlighting is kept.
                 RichTextBox_Output.SaveFile(SaveFileDialog1.FileName)
             End If
@@ -642,8 +631,7 @@ Public Class Form_Folders
                     End If
                 Next
                 '-------------
-                SaveFileDialog1.ShowDialog()
-                If Len(SaveFileDialog1.FileName) > 0 Then
+                If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     CRichTextBox(i).SaveFile(SaveFileDialog1.FileName)
                 End If
                 Exit Sub

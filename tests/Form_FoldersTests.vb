@@ -186,6 +186,37 @@ Public Class Form_FoldersTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' Clicks Save with a file name already in the dialog, as after an earlier save, and presses the
+    ''' dialog's Cancel button once it shows.
+    ''' </summary>
+    Private Sub SaveCancelled(ByVal F As lanveNex.Form_Folders, ByVal Save As Button, ByVal FileName As String)
+        F.SaveFileDialog1.FileName = FileName
+        Using Clock As New Timer With {.Interval = 200}
+            AddHandler Clock.Tick, Sub()
+                                       For Each Cancel As Button In Application.OpenForms.Cast(Of Form).SelectMany(Function(W) W.Controls.OfType(Of Button)).Where(Function(B) B.Text = "Cancel").ToList()
+                                           Cancel.PerformClick()
+                                       Next
+                                   End Sub
+            Clock.Start()
+            Save.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Save_WritesNothingWhenTheDialogIsCancelled()
+        Dim F As lanveNex.Form_Folders = Start()
+        Dim FileName As String = Path.Combine(Report(F), "report.rtf")
+        SaveCancelled(F, F.Button_Save, FileName)
+        Assert.False(File.Exists(FileName))
+
+        F.Button_NewWindow.PerformClick()
+        Dim PopOut As Form = Application.OpenForms.Cast(Of Form).Single(Function(W) W.Text.StartsWith("ACL -"))
+        SaveCancelled(F, PopOut.Controls.OfType(Of Button).Single(Function(B) B.Text = "Save"), FileName)
+        PopOut.Close()
+        Assert.False(File.Exists(FileName))
+    End Sub
+
     <Fact>
     Public Sub PopOut_ShowsTheReportInItsOwnWindow()
         Dim F As lanveNex.Form_Folders = Start()
