@@ -93,11 +93,11 @@ Public Class Form_Folders
         TextToFind = ""
         ' Builds 165 dashes, because the counter runs from 0 until it passes 164. This must match
         ' the separator built in GET_NTFP_Permissions or the shading finds nothing.
-        Dim Str As Integer = 0
+        Dim Counter As Integer = 0
         Do
             TextToFind &= "-"
-            Str += 1
-        Loop Until Str > 164
+            Counter += 1
+        Loop Until Counter > 164
 
         TextLen = RTB.TextLength
         SPos = 0
