@@ -121,7 +121,6 @@ Public Class Form_Folders
     ''' caller.
     ''' </summary>
     Private Sub GET_NTFP_Permissions(ByVal SelPath As String)
-        Dim Path As String = SelPath
         Dim Str As String
         Label_status.Text = "Status: Getting NTFS File Permissions"
         Me.Update()
@@ -129,7 +128,7 @@ Public Class Form_Folders
         ' The layout is a blank line, the path, a blank line and the 165-dash separator.
         ' Output_Color searches for these exact strings.
         RichTextBox_Output.Text &= vbCrLf
-        RichTextBox_Output.Text &= Path & vbCrLf
+        RichTextBox_Output.Text &= SelPath & vbCrLf
         Str = ""
         Dim Counter As Integer = 0
         Do
@@ -139,7 +138,7 @@ Public Class Form_Folders
         RichTextBox_Output.Text &= vbCrLf & Str
         RichTextBox_Output.Text &= vbCrLf & vbCrLf
 
-        Dim dir As DirectoryInfo = New DirectoryInfo(Path)
+        Dim dir As DirectoryInfo = New DirectoryInfo(SelPath)
         Dim dSec As DirectorySecurity = dir.GetAccessControl()
 
         ' Takes explicit and inherited rules with identities in DOMAIN\name form, and the member
@@ -291,9 +290,9 @@ Public Class Form_Folders
                     Dim i As Integer
                     ' Keeps the text after the first backslash, so "BUILTIN\Users" becomes
                     ' "Users". Mid clips the over-long length to the end of the string.
-                    For i = 1 To Len(ace.IdentityReference.Value.ToString) - 1
-                        If Mid(ace.IdentityReference.Value.ToString, i, 1) = "\" Then
-                            SearchString = Mid(ace.IdentityReference.Value.ToString, i + 1, Len(ace.IdentityReference.Value.ToString) - 1)
+                    For i = 1 To Len(ace.IdentityReference.Value) - 1
+                        If Mid(ace.IdentityReference.Value, i, 1) = "\" Then
+                            SearchString = Mid(ace.IdentityReference.Value, i + 1, Len(ace.IdentityReference.Value) - 1)
                             Exit For
                         End If
                     Next
@@ -479,9 +478,7 @@ Public Class Form_Folders
         If IsNothing(key.GetValue("DomainName")) Then
             key.SetValue("DomainName", "")
         Else
-            Dim Bits As String
-            Bits = key.GetValue("DomainName")
-            Form_Options.TextBox_DomainName.Text = Bits
+            Form_Options.TextBox_DomainName.Text = key.GetValue("DomainName")
         End If
         If IsNothing(key.GetValue("OutPutGraphics")) Then
             key.SetValue("OutPutGraphics", 1)
@@ -501,10 +498,10 @@ Public Class Form_Folders
             ' must come after the keys are created above.
             TextBox_Path.Text = "c:\"
         Else
-            Dim Bits As String
-            Bits = key.GetValue("LastRoot")
-            TreeView_Folders.RootPath = Bits
-            TextBox_Path.Text = Bits
+            Dim LastRoot As String
+            LastRoot = key.GetValue("LastRoot")
+            TreeView_Folders.RootPath = LastRoot
+            TextBox_Path.Text = LastRoot
         End If
         key.Close()
     End Sub
