@@ -656,14 +656,14 @@ Public Class Form_Folders
                 End Try
             Next
             If c = -1 Then
-                ' ReDim takes an upper bound, so Length + 0 grows each array by one. For example,
-                ' a length of 0 becomes 1 and c becomes 0.
-                ReDim Preserve CForm(CForm.Length + 0)
-                ReDim Preserve CRichTextBox(CRichTextBox.Length + 0)
-                ReDim Preserve CNTFSCount(CNTFSCount.Length + 0)
-                ReDim Preserve CSaveButton(CSaveButton.Length + 0)
-                ReDim Preserve CPrintbutton(CPrintbutton.Length + 0)
-                ReDim Preserve CCloseButton(CCloseButton.Length + 0)
+                ' ReDim takes an upper bound, so Length grows each array by one. For example, a
+                ' length of 0 becomes 1 and c becomes 0.
+                ReDim Preserve CForm(CForm.Length)
+                ReDim Preserve CRichTextBox(CRichTextBox.Length)
+                ReDim Preserve CNTFSCount(CNTFSCount.Length)
+                ReDim Preserve CSaveButton(CSaveButton.Length)
+                ReDim Preserve CPrintbutton(CPrintbutton.Length)
+                ReDim Preserve CCloseButton(CCloseButton.Length)
                 c = CForm.Length - 1
                 '-------------------------------
                 CForm(c) = New Form()
