@@ -316,16 +316,16 @@ Public Class Form_Folders
                         dirsearch.Filter = "(&(objectclass=person)(memberOf=" + EscapeLdapFilter(DistinguishedName) + "))"
                         ' Reuses the same searcher root. Only accounts whose memberOf holds this
                         ' DN directly match, so members of nested groups are not listed.
-                        Dim results2 As System.DirectoryServices.SearchResultCollection = dirsearch.FindAll()
+                        Dim MemberResults As System.DirectoryServices.SearchResultCollection = dirsearch.FindAll()
                         '-----------------------------
                         'Add the accounts deails to the Array for displaying
                         '-----------------------------
                         Dim j As Integer
-                        For j = 0 To results2.Count - 1
+                        For j = 0 To MemberResults.Count - 1
                             ' An entry without a name throws here and is left out, and the rest of
                             ' the list is still added.
                             Try
-                                Members.Add(New SearchStructure(results2(j).GetDirectoryEntry.Properties("name").Value.ToString))
+                                Members.Add(New SearchStructure(MemberResults(j).GetDirectoryEntry.Properties("name").Value.ToString))
                             Catch ex As Exception
                             End Try
                         Next
@@ -531,7 +531,7 @@ Public Class Form_Folders
     ''' HasMorePages set, so this runs again for the next page. Callers must reset PrintText before
     ''' each Print.
     ''' </summary>
-    Private Sub prnDoc_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+    Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim str As String
         Dim font As Font
         Dim fmt As StringFormat
